@@ -8,6 +8,8 @@ Public Class frmMain
  Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
   
   Form.CheckForIllegalCrossThreadCalls = False
+  ' Mono's TextBox keeps its own edit menu ahead of ContextMenuStrip unless ContextMenu is cleared.
+  txtOutput.ContextMenu = Nothing
 
   notifyIcon.Icon = Me.Icon
   Me.Text = "Syvoza Export serveur"

@@ -24,6 +24,7 @@ Public Class frmSettings
             ' None cancels the close that btOK's DialogResult would trigger, keeping the dialog
             ' open.
             DialogResult = Windows.Forms.DialogResult.None
+            Return
         End If
 
         If Not cTools.IsInteger(txtIntervalle.Text) Then
