@@ -24,10 +24,11 @@ Public Class frmMain
   End If
 
   ' An empty password means the settings were never filled in. Cancelling that dialog ends the
-  ' application.
+  ' application once its message loop runs; Mono raises Closing on Application.Exit, hence forceClose.
   If My.Settings.FTPPass.Length = 0 Then
    If frmSettings.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
-    Application.Exit()
+    forceClose = True
+    BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
     Exit Sub
    End If
   End If

@@ -1,7 +1,6 @@
 ' Stand-in for EnterpriseDT.Net.Ftp (edtFTPnet), which no registry serves. It holds only the
 ' members that cCatalog.Transfer calls and hands the work on to FluentFTP.
 Imports FluentFTP
-Imports FluentFTP.Exceptions
 
 Namespace EnterpriseDT.Net.Ftp
 
@@ -40,7 +39,7 @@ Namespace EnterpriseDT.Net.Ftp
             End If
             Try
                 client.Connect()
-            Catch ex As FtpAuthenticationException
+            Catch ex As Exceptions.FtpAuthenticationException
                 Throw New FTPAuthenticationException(ex.Message, ex)
             Catch ex As TimeoutException
                 ' FluentFTP reports a refused or silent address as a time-out.
@@ -64,7 +63,7 @@ Namespace EnterpriseDT.Net.Ftp
 
         Public Sub UploadFile(ByVal localPath As String, ByVal remoteFile As String)
             If client.UploadFile(localPath, remoteFile, FtpRemoteExists.Overwrite) = FtpStatus.Failed Then
-                Throw New FtpException("Upload of " & localPath & " failed")
+                Throw New Exceptions.FtpException("Upload of " & localPath & " failed")
             End If
         End Sub
 

@@ -12,6 +12,7 @@ listening() { (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null; }
 pkgs=""
 command -v mono >/dev/null || pkgs="$pkgs mono-complete"
 command -v xvfb-run >/dev/null || pkgs="$pkgs xvfb xauth"
+command -v trayer >/dev/null || pkgs="$pkgs trayer"
 command -v mariadbd >/dev/null || pkgs="$pkgs mariadb-server"
 /usr/bin/python3 -c 'import pyftpdlib' 2>/dev/null || pkgs="$pkgs python3-pyftpdlib"
 if [ -n "$pkgs" ]; then
