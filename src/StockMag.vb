@@ -1,12 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-
-Imports System
-Imports System.ComponentModel
-Imports System.Data
-Imports System.Data.Linq
-Imports System.Data.Linq.Mapping
 ''' <summary>
 ''' LINQ to SQL entity for dbo.StockMag: the stock and prices of one Article in one shop.
 ''' </summary>

@@ -1,7 +1,5 @@
 ' Stand-in for C1.C1Zip (ComponentOne's zip library), which no registry serves. It holds only the
 ' members that cCatalog calls and hands the work on to System.IO.Compression.
-Imports System.IO
-Imports System.IO.Compression
 
 Namespace C1.C1Zip
 

@@ -1,6 +1,5 @@
 ' Stand-in for EnterpriseDT.Net.Ftp (edtFTPnet), which no registry serves. It holds only the
 ' members that cCatalog.Transfer calls and hands the work on to FluentFTP.
-Imports FluentFTP
 
 Namespace EnterpriseDT.Net.Ftp
 

@@ -1,6 +1,5 @@
 ' Stand-in for Syvoza.slTools, the maker's tool library, which no registry serves. It holds only
 ' the members that extExportSrv calls.
-Imports System.Windows.Forms
 
 Namespace Syvoza.slTools
 

@@ -1,6 +1,5 @@
 ' What the tests share: the hosts that stubs/hosts.sh starts, the Detail rows, and the handling of
 ' the modal dialogs that the program opens.
-Imports MySqlConnector
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 

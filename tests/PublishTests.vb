@@ -1,4 +1,3 @@
-Imports System.IO.Compression
 
 Public Class PublishTests
 

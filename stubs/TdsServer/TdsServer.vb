@@ -4,12 +4,6 @@
 ' runs each statement on MariaDB with the received parameters and sends the rows back. The only
 ' rewrite of the SQL is T-SQL's [name] quoting into MariaDB's `name`.
 ' Usage: mono TdsServer.exe "<MariaDB connection string>" [port, default 1433]
-Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Text
-Imports System.Text.RegularExpressions
-Imports MySqlConnector
 
 Module TdsServer
 
