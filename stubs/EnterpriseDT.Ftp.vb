@@ -18,7 +18,7 @@ Namespace EnterpriseDT.Net.Ftp
         Private client As FtpClient
 
         Public Property ServerAddress As String
-        Public Property ServerPort As Integer = 21
+        Public Property ServerPort As Integer
         Public Property UserName As String
         Public Property Password As String
         ''' <summary>Milliseconds.</summary>
