@@ -87,8 +87,11 @@ Public Class cCatalog
                         ' the same name.
                         If My.Computer.FileSystem.FileExists(compressedFile) Then My.Computer.FileSystem.DeleteFile(compressedFile)
                         Dim enZip As New C1.C1Zip.C1ZipFile(compressedFile, True)
-                        enZip.Entries.Add(fileName)
-                        enZip.Close()
+                        Try
+                            enZip.Entries.Add(fileName)
+                        Finally
+                            enZip.Close()
+                        End Try
                     End If
 
                 End With

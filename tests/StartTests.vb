@@ -11,6 +11,15 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub AnnulerAtTheFirstStartEndsTheProgram()
+        Settings.FTPPass = ""
+        Dim f As New frmMain
+        Dialogs(Sub() f.Show(), Sub(d) DirectCast(d, frmSettings).btCancel.PerformClick())
+        Application.DoEvents()
+        Assert.True(f.IsDisposed)
+    End Sub
+
+    <Fact>
     Public Sub CloseWithoutQuitterMinimisesAndQuitterCloses()
         Settings.FTPPass = "export"
         Using f As New frmMain
