@@ -1,14 +1,11 @@
 Public Module defs
 
     ''' <summary>
-    ''' The catalog layouts. The settings dialog names them after its radio buttons, cCatalog after
-    ''' the layouts: dravavik is the 6-column socloz layout, alrania the 4-column kiki one.
+    ''' The catalog layouts: socloz has 6 columns, kiki 4.
     ''' </summary>
     Public Enum outputFormatEnum
         socloz = 0
         kiki = 1
-        dravavik = socloz
-        alrania = kiki
     End Enum
 
     ''' <summary>

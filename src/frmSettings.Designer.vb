@@ -37,8 +37,8 @@ Partial Class frmSettings
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.chkCompress = New System.Windows.Forms.CheckBox()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
-        Me.rbAlrania = New System.Windows.Forms.RadioButton()
-        Me.rbDravaVik = New System.Windows.Forms.RadioButton()
+        Me.rbKiki = New System.Windows.Forms.RadioButton()
+        Me.rbSocloz = New System.Windows.Forms.RadioButton()
         Me.chkransferFTP = New System.Windows.Forms.CheckBox()
         Me.GroupBox1.SuspendLayout()
         Me.GroupBox2.SuspendLayout()
@@ -183,8 +183,8 @@ Partial Class frmSettings
         '
         'GroupBox2
         '
-        Me.GroupBox2.Controls.Add(Me.rbAlrania)
-        Me.GroupBox2.Controls.Add(Me.rbDravaVik)
+        Me.GroupBox2.Controls.Add(Me.rbKiki)
+        Me.GroupBox2.Controls.Add(Me.rbSocloz)
         Me.GroupBox2.Location = New System.Drawing.Point(21, 76)
         Me.GroupBox2.Name = "GroupBox2"
         Me.GroupBox2.Size = New System.Drawing.Size(416, 76)
@@ -192,27 +192,27 @@ Partial Class frmSettings
         Me.GroupBox2.TabStop = False
         Me.GroupBox2.Text = "Format de sortie"
         '
-        'rbAlrania
+        'rbKiki
         '
-        Me.rbAlrania.AutoSize = True
-        Me.rbAlrania.Location = New System.Drawing.Point(16, 44)
-        Me.rbAlrania.Name = "rbAlrania"
-        Me.rbAlrania.Size = New System.Drawing.Size(236, 17)
-        Me.rbAlrania.TabIndex = 1
-        Me.rbAlrania.Text = "code EAN;code magasin;Quantité;Prix vente" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10)
-        Me.rbAlrania.UseVisualStyleBackColor = True
+        Me.rbKiki.AutoSize = True
+        Me.rbKiki.Location = New System.Drawing.Point(16, 44)
+        Me.rbKiki.Name = "rbKiki"
+        Me.rbKiki.Size = New System.Drawing.Size(236, 17)
+        Me.rbKiki.TabIndex = 1
+        Me.rbKiki.Text = "code EAN;code magasin;Quantité;Prix vente" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10)
+        Me.rbKiki.UseVisualStyleBackColor = True
         '
-        'rbDravaVik
+        'rbSocloz
         '
-        Me.rbDravaVik.AutoSize = True
-        Me.rbDravaVik.Checked = True
-        Me.rbDravaVik.Location = New System.Drawing.Point(16, 20)
-        Me.rbDravaVik.Name = "rbDravaVik"
-        Me.rbDravaVik.Size = New System.Drawing.Size(374, 17)
-        Me.rbDravaVik.TabIndex = 0
-        Me.rbDravaVik.TabStop = True
-        Me.rbDravaVik.Text = "code magasin;code EAN;code Syvoza;Quantité;Prix vente;Prix vente solde"
-        Me.rbDravaVik.UseVisualStyleBackColor = True
+        Me.rbSocloz.AutoSize = True
+        Me.rbSocloz.Checked = True
+        Me.rbSocloz.Location = New System.Drawing.Point(16, 20)
+        Me.rbSocloz.Name = "rbSocloz"
+        Me.rbSocloz.Size = New System.Drawing.Size(374, 17)
+        Me.rbSocloz.TabIndex = 0
+        Me.rbSocloz.TabStop = True
+        Me.rbSocloz.Text = "code magasin;code EAN;code Syvoza;Quantité;Prix vente;Prix vente solde"
+        Me.rbSocloz.UseVisualStyleBackColor = True
         '
         'chkransferFTP
         '
@@ -271,7 +271,7 @@ Partial Class frmSettings
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents chkCompress As System.Windows.Forms.CheckBox
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
-    Friend WithEvents rbAlrania As System.Windows.Forms.RadioButton
-    Friend WithEvents rbDravaVik As System.Windows.Forms.RadioButton
+    Friend WithEvents rbKiki As System.Windows.Forms.RadioButton
+    Friend WithEvents rbSocloz As System.Windows.Forms.RadioButton
     Friend WithEvents chkransferFTP As System.Windows.Forms.CheckBox
 End Class

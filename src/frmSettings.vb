@@ -8,12 +8,12 @@ Public Class frmSettings
         txtIntervalle.Text = My.Settings.intervalleH
         chkCompress.Checked = My.Settings.Compress
 
-        ' A value matching neither case leaves the designer default, rbDravaVik, checked.
+        ' A value matching neither case leaves the designer default, rbSocloz, checked.
         Select Case My.Settings.OutputFormat
-            Case defs.outputFormatEnum.dravavik
-                rbDravaVik.Checked = True
-            Case defs.outputFormatEnum.alrania
-                rbAlrania.Checked = True
+            Case defs.outputFormatEnum.socloz
+                rbSocloz.Checked = True
+            Case defs.outputFormatEnum.kiki
+                rbKiki.Checked = True
         End Select
 
     End Sub
@@ -34,10 +34,10 @@ Public Class frmSettings
         End If
         My.Settings.intervalleH = txtIntervalle.Text
         My.Settings.Compress = chkCompress.Checked
-        If rbDravaVik.Checked Then
-            My.Settings.OutputFormat = defs.outputFormatEnum.dravavik
-        ElseIf rbAlrania.Checked Then
-            My.Settings.OutputFormat = defs.outputFormatEnum.alrania
+        If rbSocloz.Checked Then
+            My.Settings.OutputFormat = defs.outputFormatEnum.socloz
+        ElseIf rbKiki.Checked Then
+            My.Settings.OutputFormat = defs.outputFormatEnum.kiki
         End If
 
         ' Bound fields already updated the settings as they changed; this persists them too.

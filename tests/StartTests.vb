@@ -40,7 +40,7 @@ Public Class StartTests
                     Dim s = DirectCast(f, frmSettings)
                     s.txtMagList.Text = "4;5"
                     s.txtIntervalle.Text = "3"
-                    s.rbAlrania.Checked = True
+                    s.rbKiki.Checked = True
                     s.btOK.PerformClick()
                 End Sub)
         Assert.Equal(DialogResult.OK, result)
