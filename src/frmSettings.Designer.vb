@@ -39,7 +39,7 @@ Partial Class frmSettings
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
         Me.rbKiki = New System.Windows.Forms.RadioButton()
         Me.rbSocloz = New System.Windows.Forms.RadioButton()
-        Me.chkransferFTP = New System.Windows.Forms.CheckBox()
+        Me.chkTransferFTP = New System.Windows.Forms.CheckBox()
         Me.GroupBox1.SuspendLayout()
         Me.GroupBox2.SuspendLayout()
         Me.SuspendLayout()
@@ -214,18 +214,18 @@ Partial Class frmSettings
         Me.rbSocloz.Text = "code magasin;code EAN;code Syvoza;Quantité;Prix vente;Prix vente solde"
         Me.rbSocloz.UseVisualStyleBackColor = True
         '
-        'chkransferFTP
+        'chkTransferFTP
         '
-        Me.chkransferFTP.AutoSize = True
-        Me.chkransferFTP.Checked = My.MySettings.Default.FTPTransfer
-        Me.chkransferFTP.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.chkransferFTP.DataBindings.Add(New System.Windows.Forms.Binding("Checked", My.MySettings.Default, "FTPTransfer", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
-        Me.chkransferFTP.Location = New System.Drawing.Point(21, 167)
-        Me.chkransferFTP.Name = "chkransferFTP"
-        Me.chkransferFTP.Size = New System.Drawing.Size(156, 17)
-        Me.chkransferFTP.TabIndex = 15
-        Me.chkransferFTP.Text = "Transférer après génération"
-        Me.chkransferFTP.UseVisualStyleBackColor = True
+        Me.chkTransferFTP.AutoSize = True
+        Me.chkTransferFTP.Checked = My.MySettings.Default.FTPTransfer
+        Me.chkTransferFTP.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.chkTransferFTP.DataBindings.Add(New System.Windows.Forms.Binding("Checked", My.MySettings.Default, "FTPTransfer", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.chkTransferFTP.Location = New System.Drawing.Point(21, 167)
+        Me.chkTransferFTP.Name = "chkTransferFTP"
+        Me.chkTransferFTP.Size = New System.Drawing.Size(156, 17)
+        Me.chkTransferFTP.TabIndex = 15
+        Me.chkTransferFTP.Text = "Transférer après génération"
+        Me.chkTransferFTP.UseVisualStyleBackColor = True
         '
         'frmSettings
         '
@@ -235,7 +235,7 @@ Partial Class frmSettings
         Me.CancelButton = Me.btCancel
         Me.ClientSize = New System.Drawing.Size(455, 387)
         Me.ControlBox = False
-        Me.Controls.Add(Me.chkransferFTP)
+        Me.Controls.Add(Me.chkTransferFTP)
         Me.Controls.Add(Me.GroupBox2)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.txtIntervalle)
@@ -273,5 +273,5 @@ Partial Class frmSettings
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents rbKiki As System.Windows.Forms.RadioButton
     Friend WithEvents rbSocloz As System.Windows.Forms.RadioButton
-    Friend WithEvents chkransferFTP As System.Windows.Forms.CheckBox
+    Friend WithEvents chkTransferFTP As System.Windows.Forms.CheckBox
 End Class
