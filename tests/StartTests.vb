@@ -33,7 +33,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub SettingsDialogSavesAlraniaAsTheKikiLayout()
+    Public Sub SettingsDialogSavesTheKikiLayout()
         Dim result = DialogResult.None
         Dialogs(Sub() result = extExportSrv.My.Forms.frmSettings.ShowDialog(),
                 Sub(f)
